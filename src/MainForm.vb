@@ -237,7 +237,7 @@ Public Class MainForm
             .Columns("No").Width = 40
             .Columns("No").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
             .Columns("Disp").Width = 270
-            .Columns("kumi").Visible = False
+            .Columns("Kumi").Visible = False
             .Columns("ClassSex").Visible = False
             .Columns("KyoriSyumoku").Visible = False
             .Columns("UID").Visible = False
