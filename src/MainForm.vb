@@ -745,7 +745,7 @@ Public Class MainForm
         ElseIf DGVDetail.Rows(SelectedRowIndexDetail).Cells("TCheck").Value = 1 Then
             Dim TeamNameTemp As String = DGVDetail.Rows(SelectedRowIndexDetail).Cells("Team").Value.ToString
             If MessageBox.Show($"「{TeamNameTemp}」の棄権を解除しますか？", "棄権を解除", MessageBoxButtons.OKCancel, MessageBoxIcon.Question) = DialogResult.OK Then
-                Dim KyogiNoTEMP As Integer = DGV.SelectedRows(0).Cells("No").Value
+                Dim KyogiNoTEMP As Integer = DGV.SelectedRows(0).Cells("UID").Value
                 Dim KumiTEMP As Integer = DGVDetail.Rows(SelectedRowIndexDetail).Cells("KUMI").Value
                 Dim SuiroTEMP As Integer = DGVDetail.Rows(SelectedRowIndexDetail).Cells("SUIRO").Value
                 ' Resetting 事由入力ステータス to 0 puts the team back into the チーム数 and 未入力 counts.
@@ -759,7 +759,7 @@ Public Class MainForm
         Else
             Dim TeamNameTemp As String = DGVDetail.Rows(SelectedRowIndexDetail).Cells("Team").Value.ToString
             If MessageBox.Show($"「{TeamNameTemp}」を棄権にしますか？", "棄権に変更", MessageBoxButtons.OKCancel, MessageBoxIcon.Question) = DialogResult.OK Then
-                Dim KyogiNoTEMP As Integer = DGV.SelectedRows(0).Cells("No").Value
+                Dim KyogiNoTEMP As Integer = DGV.SelectedRows(0).Cells("UID").Value
                 Dim KumiTEMP As Integer = DGVDetail.Rows(SelectedRowIndexDetail).Cells("KUMI").Value
                 Dim SuiroTEMP As Integer = DGVDetail.Rows(SelectedRowIndexDetail).Cells("SUIRO").Value
                 ' 事由表示 takes a different value when オープン is non-zero.

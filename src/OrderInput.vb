@@ -323,8 +323,8 @@ Public Class OrderInput
     End Function
 
     ''' <summary>
-    ''' Returns the 学校コード shared by all four swimmers, "空" if that shared value is empty, and "異"
-    ''' otherwise.
+    ''' Returns the 学校コード shared by all four swimmers, "空" if that shared value is empty or fewer
+    ''' than four boxes name a known swimmer, and "異" otherwise.
     ''' </summary>
     Private Function CheckGaku() As String
         Dim retval As String = "異"
@@ -339,6 +339,7 @@ Public Class OrderInput
                 End If
             End If
         Next
+        If sgakus.Count < 4 Then Return "空"
         If sgakus(0) = sgakus(1) And sgakus(0) = sgakus(2) And sgakus(0) = sgakus(3) Then
             If sgakus(0) = "" Then
                 retval = "空"

@@ -42,7 +42,12 @@ Public Module Harness
         End Using
     End Function
 
-    ''' <summary>Runs body on a new thread, as the program's UI thread, and rethrows what failed there.</summary>
+    <ThreadStatic> Private AnswerFailure As Exception
+
+    ''' <summary>
+    ''' Runs body on a new thread, as the program's UI thread, and rethrows what failed there or in
+    ''' an answer to a dialog.
+    ''' </summary>
     Public Sub OnUiThread(body As Action)
         Dim failure As Exception = Nothing
         Dim ui As New Thread(Sub()
@@ -51,6 +56,7 @@ Public Module Harness
                                  Catch ex As Exception
                                      failure = ex
                                  End Try
+                                 If AnswerFailure IsNot Nothing Then failure = AnswerFailure
                              End Sub)
         ui.SetApartmentState(ApartmentState.STA)
         ui.Start()
@@ -68,7 +74,12 @@ Public Module Harness
                                    Dim shown = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = typeName AndAlso f.Visible)
                                    If shown Is Nothing Then Return
                                    timer.Stop()
-                                   answer(shown)
+                                   Try
+                                       answer(shown)
+                                   Catch ex As Exception
+                                       AnswerFailure = ex
+                                       shown.Close()
+                                   End Try
                                End Sub
         timer.Start()
     End Sub
