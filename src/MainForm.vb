@@ -411,6 +411,9 @@ Public Class MainForm
         End With
         Dreader.Close()
         cn.Close()
+        ' Mono's grid keeps earlier rows selected when a row is selected in code, although
+        ' MultiSelect is False, so the selection is cleared before each such choice.
+        DGV.ClearSelection()
         DGV.Rows(SelectedRowIndex).Selected = True
         lblChangeTime.Text = DateAndTime.Now.ToShortTimeString & " 更新"
     End Sub
@@ -446,6 +449,7 @@ Public Class MainForm
         ' InputDetail has already selected the first lane; this restores the previous lane by
         ' index.
         If Not (DGVDetail.SelectedRows.Count = 0) Then
+            DGVDetail.ClearSelection()
             DGVDetail.Rows(SelectedRowIndexDetail).Selected = True
             Call SetMember(SelectedRowIndexDetail)
             DGVDetail.FirstDisplayedScrollingRowIndex = FirstDetailIndex
@@ -617,6 +621,7 @@ Public Class MainForm
             Call AllCheck()
             DGVMember.Rows.Clear()
 
+            DGV.ClearSelection()
             DGV.Rows(SelectedRowIndex).Selected = True
             Call InputDetail(SelectedRowIndex)
             DGV.FirstDisplayedScrollingRowIndex = FirstIndex
@@ -831,6 +836,7 @@ Public Class MainForm
             DGVMember.Rows.Clear()
             DGV.Rows(SelectedRowIndexTemp).Selected = True
             Call InputDetail(SelectedRowIndexTemp)
+            DGVDetail.ClearSelection()
             DGVDetail.Rows(SelectedRowIndexDetailTemp).Selected = True
             DGVDetail.CurrentCell = DGVDetail(DGVDetail.CurrentCell.ColumnIndex, SelectedRowIndexDetailTemp)
             DGV.FirstDisplayedScrollingRowIndex = FirstIndex
@@ -913,6 +919,7 @@ Public Class MainForm
         Dim FirstIndex As Integer = DGV.FirstDisplayedScrollingRowIndex
         Call AllCheck()
         DGV.FirstDisplayedScrollingRowIndex = FirstIndex
+        DGV.ClearSelection()
         DGV.Rows(SelectedRowIndex).Selected = True
         ' Beyond row 9 the grid scrolls so the selected row is the tenth visible one; index 15
         ' makes row 6 the first shown.

@@ -116,8 +116,36 @@ Public Module Harness
 
     ''' <summary>Raises a key press on a control as the keyboard would.</summary>
     Public Sub PressKey(target As Control, key As Keys)
-        Dim onKeyDown = GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dim onKeyDown = target.GetType().GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         onKeyDown.Invoke(target, {New KeyEventArgs(key)})
         Application.DoEvents()
+    End Sub
+End Module
+
+Public Module Input
+    Private Sub Raise(target As Object, method As String, args As EventArgs)
+        target.GetType().GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {args.GetType()}, Nothing).Invoke(target, {args})
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>A left click on a cell of a grid, as the mouse gives it.</summary>
+    Public Sub ClickCell(grid As DataGridView, column As Integer, row As Integer)
+        Dim cell = grid.GetCellDisplayRectangle(column, row, False)
+        Raise(grid, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, cell.X + 5, cell.Y + 5, 0))
+    End Sub
+
+    ''' <summary>A double-click on a cell of a grid, after selecting its row.</summary>
+    Public Sub DoubleClickCell(grid As DataGridView, column As Integer, row As Integer)
+        grid.CurrentCell = grid.Rows(row).Cells(column)
+        Raise(grid, "OnCellMouseDoubleClick", New DataGridViewCellMouseEventArgs(column, row, 5, 5, New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0)))
+    End Sub
+
+    ''' <summary>Leaving a text box: its Validating handlers run.</summary>
+    Public Sub Validate(box As Control)
+        Raise(box, "OnValidating", New ComponentModel.CancelEventArgs())
+    End Sub
+
+    Public Sub Tick(timer As Windows.Forms.Timer)
+        Raise(timer, "OnTick", EventArgs.Empty)
     End Sub
 End Module
