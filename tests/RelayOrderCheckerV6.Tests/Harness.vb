@@ -123,6 +123,11 @@ Public Module Harness
 End Module
 
 Public Module Input
+    ''' <summary>The values of one column of a grid, top to bottom.</summary>
+    Public Function Column(grid As DataGridView, name As String) As String()
+        Return grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) Convert.ToString(r.Cells(name).Value)).ToArray()
+    End Function
+
     Private Sub Raise(target As Object, method As String, args As EventArgs)
         target.GetType().GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {args.GetType()}, Nothing).Invoke(target, {args})
         Application.DoEvents()

@@ -1,10 +1,6 @@
 Imports System.Drawing
 
 Public Class MainWindowTests
-    Private Shared Function Column(grid As DataGridView, name As String) As String()
-        Return grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) Convert.ToString(r.Cells(name).Value)).ToArray()
-    End Function
-
     <Fact>
     Public Sub ShowsMeetNameRelayEventsWithCountsAndColours()
         ResetDatabase()
