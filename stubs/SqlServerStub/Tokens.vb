@@ -85,13 +85,12 @@ Friend Class TokenWriter
 
     Private Enum Kind
         Int
-        Float
         Text
     End Enum
 
     ''' <summary>
     ''' COLMETADATA, in browse mode TABNAME and COLINFO from SQLite's base table and key
-    ''' information, then the rows. Numbers go out as int (bigint when too large), text as
+    ''' information, then the rows. Integers go out as int (bigint when too large), text as
     ''' nvarchar.
     ''' </summary>
     Public Sub Result(reader As SqliteDataReader, rows As List(Of Object()), browse As Boolean)
@@ -112,8 +111,6 @@ Friend Class TokenWriter
             Select Case kinds(c)
                 Case Kind.Int
                     Bytes(&H26, sizes(c))
-                Case Kind.Float
-                    Bytes(&H6D, 8)
                 Case Else
                     Bytes(&HE7)
                     U16(8000)
@@ -137,13 +134,6 @@ Friend Class TokenWriter
                             Bytes(8)
                             Raw(BitConverter.GetBytes(Convert.ToInt64(value)))
                         End If
-                    Case Kind.Float
-                        If IsDBNull(value) Then
-                            Bytes(0)
-                        Else
-                            Bytes(8)
-                            Raw(BitConverter.GetBytes(Convert.ToDouble(value)))
-                        End If
                     Case Else
                         If IsDBNull(value) Then
                             U16(&HFFFF)
@@ -161,13 +151,10 @@ Friend Class TokenWriter
         declared = declared.ToUpperInvariant()
         If declared.Contains("INT") Then Return Kind.Int
         If declared.Contains("CHAR") OrElse declared.Contains("TEXT") Then Return Kind.Text
-        If declared.Contains("REAL") OrElse declared.Contains("FLOA") OrElse declared.Contains("DOUB") Then Return Kind.Float
-        Dim found = Kind.Int
         For Each row In rows
             If TypeOf row(c) Is String Then Return Kind.Text
-            If TypeOf row(c) Is Double Then found = Kind.Float
         Next
-        Return found
+        Return Kind.Int
     End Function
 
     Private Sub BrowseInfo(schema As DataTable, count As Integer)
@@ -225,35 +212,32 @@ Friend Class TokenReader
     End Function
 
     Public Function Text(chars As Integer) As String
-        Return Bytes(chars * 2, Encoding.Unicode)
+        Return Unicode(chars * 2)
     End Function
 
-    Private Function Bytes(count As Integer, encoding As Encoding) As String
+    Private Function Unicode(count As Integer) As String
         Position += count
-        Return encoding.GetString(Data, Position - count, count)
+        Return Encoding.Unicode.GetString(Data, Position - count, count)
     End Function
 
     ''' <summary>One parameter's TYPE_INFO and value.</summary>
     Public Function Value() As Object
         Dim type = [Byte]()
         Select Case type
-            Case &H26, &H68, &H6D ' INTN, BITN, FLTN
+            Case &H26 ' INTN
                 [Byte]()
                 Dim size = [Byte]()
                 Position += size
                 If size = 0 Then Return DBNull.Value
-                If type = &H68 Then Return Data(Position - 1) <> 0
-                If type = &H6D Then Return If(size = 4, CDbl(BitConverter.ToSingle(Data, Position - 4)), BitConverter.ToDouble(Data, Position - 8))
                 Select Case size
                     Case 1 : Return Data(Position - 1)
                     Case 2 : Return BitConverter.ToInt16(Data, Position - 2)
                     Case 4 : Return BitConverter.ToInt32(Data, Position - 4)
                     Case Else : Return BitConverter.ToInt64(Data, Position - 8)
                 End Select
-            Case &HE7, &HEF, &HA7, &HAF ' NVARCHAR, NCHAR, VARCHAR, CHAR
+            Case &HE7 ' NVARCHAR
                 Dim maxLength = U16()
                 Position += 5
-                Dim encoding = If(type = &HE7 OrElse type = &HEF, System.Text.Encoding.Unicode, System.Text.Encoding.UTF8)
                 If maxLength = &HFFFF Then
                     Dim total = BitConverter.ToUInt64(Data, Position)
                     Position += 8
@@ -262,19 +246,19 @@ Friend Class TokenReader
                     Do
                         Dim chunk = Int()
                         If chunk = 0 Then Exit Do
-                        result.Append(Bytes(chunk, encoding))
+                        result.Append(Unicode(chunk))
                     Loop
                     Return result.ToString()
                 End If
                 Dim length = U16()
                 If length = &HFFFF Then Return DBNull.Value
-                Return Bytes(length, encoding)
-            Case &H63, &H23 ' NTEXT, TEXT
+                Return Unicode(length)
+            Case &H63 ' NTEXT
                 Int()
                 Position += 5
                 Dim length = Int()
                 If length = -1 Then Return DBNull.Value
-                Return Bytes(length, If(type = &H63, System.Text.Encoding.Unicode, System.Text.Encoding.UTF8))
+                Return Unicode(length)
             Case Else
                 Throw New NotSupportedException("Parameter type " & type & " is not supported by the stand-in.")
         End Select

@@ -1,36 +1,31 @@
 Imports System.Drawing
 
 Public Class ServerSelectionTests
-    <Fact>
-    Public Sub NameThatAnswersShowsBlueMessageEnablesFinishAndIsSavedWithInstance()
+    ''' <summary>Types a server name in the dialog and presses 接続確認; gives the message, its colour and whether 設定完了 is enabled.</summary>
+    Private Shared Function CheckName(name As String) As Tuple(Of String, Color, Boolean)
         ResetDatabase()
         Global.RelayOrderCheckerV6.My.MySettings.Default.V6Servername = ""
+        Dim result As Tuple(Of String, Color, Boolean) = Nothing
         OnUiThread(Sub()
                        Using dialog As New Main_ServerSelect
                            dialog.Show()
-                           dialog.TbxServerName.Text = "localhost"
+                           dialog.TbxServerName.Text = name
                            dialog.CheckServerConnection.PerformClick()
-                           Assert.Equal("Server Name = localhost\SQLEXPRESS" & vbNewLine & "サーバーとの接続に成功しました。", dialog.tbxMessage.Text)
-                           Assert.Equal(Color.LightSkyBlue, dialog.tbxMessage.BackColor)
-                           Assert.True(dialog.Button2.Enabled)
+                           result = Tuple.Create(dialog.tbxMessage.Text, dialog.tbxMessage.BackColor, dialog.Button2.Enabled)
                        End Using
                    End Sub)
+        Return result
+    End Function
+
+    <Fact>
+    Public Sub NameThatAnswersShowsBlueMessageEnablesFinishAndIsSavedWithInstance()
+        Assert.Equal(Tuple.Create("Server Name = localhost\SQLEXPRESS" & vbNewLine & "サーバーとの接続に成功しました。", Color.LightSkyBlue, True), CheckName("localhost"))
         Assert.Equal("localhost\SQLEXPRESS", Global.RelayOrderCheckerV6.My.MySettings.Default.V6Servername)
     End Sub
 
     <Fact>
     Public Sub NameThatNoServerAnswersShowsRedMessageAndKeepsFinishDisabled()
-        ResetDatabase()
-        Global.RelayOrderCheckerV6.My.MySettings.Default.V6Servername = ""
-        OnUiThread(Sub()
-                       Using dialog As New Main_ServerSelect
-                           dialog.Show()
-                           dialog.TbxServerName.Text = "nosuchserver"
-                           dialog.CheckServerConnection.PerformClick()
-                           Assert.Equal("Server Name = nosuchserver\SQLEXPRESS" & vbNewLine & "サーバーに接続できません！！！", dialog.tbxMessage.Text)
-                           Assert.Equal(Color.OrangeRed, dialog.tbxMessage.BackColor)
-                           Assert.False(dialog.Button2.Enabled)
-                       End Using
-                   End Sub)
+        Assert.Equal(Tuple.Create("Server Name = nosuchserver\SQLEXPRESS" & vbNewLine & "サーバーに接続できません！！！", Color.OrangeRed, False), CheckName("nosuchserver"))
+        Assert.Equal("", Global.RelayOrderCheckerV6.My.MySettings.Default.V6Servername)
     End Sub
 End Class
