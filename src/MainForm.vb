@@ -202,7 +202,8 @@ Public Class MainForm
         blnLoadFinished = True
         Call TimerReset()
 
-        DGV.Rows(0).Selected = True
+        ' A meet without relay events leaves the list empty.
+        If DGV.Rows.Count > 0 Then DGV.Rows(0).Selected = True
 
     End Sub
     Private Sub AllCheck()
@@ -414,7 +415,7 @@ Public Class MainForm
         ' Mono's grid keeps earlier rows selected when a row is selected in code, although
         ' MultiSelect is False, so the selection is cleared before each such choice.
         DGV.ClearSelection()
-        DGV.Rows(SelectedRowIndex).Selected = True
+        If DGV.Rows.Count > 0 Then DGV.Rows(SelectedRowIndex).Selected = True
         lblChangeTime.Text = DateAndTime.Now.ToShortTimeString & " 更新"
     End Sub
 
@@ -443,6 +444,7 @@ Public Class MainForm
         End If
 
         Call AllCheck()
+        If DGV.Rows.Count = 0 Then Exit Sub
         DGV.Rows(SelectedRowIndex).Selected = True
         DGV.FirstDisplayedScrollingRowIndex = FirstIndex
         Call InputDetail(SelectedRowIndex)
@@ -794,6 +796,7 @@ Public Class MainForm
     End Sub
 
     Private Sub OrderInputFormOpen()
+        If DGVDetail.SelectedRows.Count = 0 Then Exit Sub
         Dim Order As OrderInput = New OrderInput
         Dim UKS As UKS = Nothing
         Dim SelectedRowIndexDetailTemp As Integer = DGVDetail.SelectedRows(0).Index
@@ -815,7 +818,7 @@ Public Class MainForm
                              CInt(DGV.Rows(SelectedRowIndexTemp).Cells("Suiro").Value))
         UKS.TeamID = DGVDetail.Rows(SelectedRowIndexDetailTemp).Cells("TeamID").Value
         Debug.Print("********************")
-        Debug.Print(UKS.TeamID.ToString.Substring(0, 2))
+        Debug.Print(Strings.Left(UKS.TeamID, 2))
         ' A four-character TeamID gets a leading zero, so "1234" becomes "01234"; other lengths
         ' pass unchanged.
         If Len(UKS.TeamID) = 4 Then
@@ -887,14 +890,16 @@ Public Class MainForm
                 e.Graphics.DrawLine(pen, x, y, x2, y)
             End If
         End If
+        pen.Dispose()
     End Sub
 
     Private Sub MainForm_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         Dim SelectedRowIndex As Integer
+        If DGV.Rows.Count = 0 Then Exit Sub
         If DGV.SelectedRows.Count <= 0 Then
             DGV.Rows(Me.SelectedRowIndexTemp).Selected = True
             Call InputDetail(Me.SelectedRowIndexTemp)
-            DGVDetail.Rows(Me.SelectedRowIndexDetailTemp).Selected = True
+            If DGVDetail.Rows.Count > 0 Then DGVDetail.Rows(Me.SelectedRowIndexDetailTemp).Selected = True
 
             Exit Sub
         Else
@@ -945,12 +950,18 @@ Public Class MainForm
     End Sub
 
     Private Sub RelayRefleshTimer_Tick(sender As Object, e As EventArgs) Handles RelayRefleshTimer.Tick
+        ' No selected event means an earlier tick has stored the indices and no key has restored
+        ' them since, so they are kept.
+        Dim blnStored As Boolean = (DGV.SelectedRows.Count = 0)
         Call DataReflesh()
         ' After the automatic refresh, the current event and lane indices are stored, and then the
         ' selection and the detail grids are emptied. On the next key press, MainForm_KeyDown
-        ' finds no selected event row and restores both from these fields.
-        SelectedRowIndexTemp = DGV.SelectedRows(0).Index
-        SelectedRowIndexDetailTemp = DGVDetail.SelectedRows(0).Index
+        ' finds no selected event row and restores both from these fields. An event without lanes
+        ' stores the first lane.
+        If Not blnStored Then
+            SelectedRowIndexTemp = DGV.SelectedRows(0).Index
+            SelectedRowIndexDetailTemp = If(DGVDetail.SelectedRows.Count > 0, DGVDetail.SelectedRows(0).Index, 0)
+        End If
         DGV.ClearSelection()
         DGVDetail.Rows.Clear()
         DGVMember.Rows.Clear()

@@ -9,8 +9,9 @@ Public Class Main_SelectTaikai
         If CheckServerConnection(My.Settings.V6Servername) = False Then
             '接続に失敗した場合
             Dim F As New Main_ServerSelect
-            ' The list loads next whatever this dialog returns, using cn's last connection string.
-            F.ShowDialog()
+            ' The list loads only after 設定完了, which needs a successful check; otherwise it stays
+            ' empty until サーバーの選択 succeeds.
+            If F.ShowDialog() <> DialogResult.OK Then Exit Sub
         End If
         RefleshTaikai() '大会リストを表示
     End Sub

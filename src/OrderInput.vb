@@ -287,6 +287,8 @@ Public Class OrderInput
                     row = MainForm.tblName.Select("選手番号 = " + code + " AND 性別コード = 1 ")
                 ElseIf _target.Disp.Contains("女子") Then
                     row = MainForm.tblName.Select("選手番号 = " + code + " AND 性別コード = 2 ")
+                Else
+                    row = MainForm.tblName.Select("選手番号 = " + code)
                 End If
                 If row.Count = 0 Then dispteam += "性別違い"
                 If _target.Disp.Contains("男子") Then

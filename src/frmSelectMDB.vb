@@ -113,6 +113,7 @@ Public Class frmSelectMDB
                 rs.Close()
                 cn.Close()
             Catch ex As Exception
+                cn.Close()
             End Try
         Next
         Me.DataGridView1.Sort(DataGridView1.Columns(0), System.ComponentModel.ListSortDirection.Ascending)
@@ -121,6 +122,8 @@ Public Class frmSelectMDB
     Private Sub DataGridView1_MouseDoubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles DataGridView1.MouseDoubleClick
         Dim hti As DataGridView.HitTestInfo = DataGridView1.HitTest(e.X,
                                                                     e.Y)
+        ' Only a double-click on a row's cell opens that meet.
+        If hti.Type <> DataGridViewHitTestType.Cell Then Exit Sub
 
         My.Settings.ResultDataFileName = DataGridView1.CurrentRow.Cells("File").Value.ToString
         MainForm.Show()

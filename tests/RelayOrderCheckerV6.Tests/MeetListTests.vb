@@ -51,4 +51,23 @@ Public Class MeetListTests
                        End Using
                    End Sub)
     End Sub
+
+    <Fact>
+    Public Sub ClosingServerSelectionWithoutAWorkingServerLeavesTheListOpenAndEmpty()
+        ResetDatabase()
+        Global.RelayOrderCheckerV6.My.MySettings.Default.V6Servername = "nosuchserver\SQLEXPRESS"
+        Dim listShown = False
+        OnUiThread(Sub()
+                       Using list As New Main_SelectTaikai
+                           WhenShown("Main_ServerSelect", Sub(f) f.Close())
+                           WhenShown("Main_SelectTaikai", Sub(f)
+                                                              listShown = True
+                                                              Assert.Equal(0, list.dgvTaikai.Rows.Count)
+                                                              list.Button1.PerformClick()
+                                                          End Sub)
+                           list.ShowDialog()
+                       End Using
+                   End Sub)
+        Assert.True(listShown)
+    End Sub
 End Class

@@ -50,4 +50,44 @@ Public Class MovingAndRefreshTests
                        main.Close()
                    End Sub)
     End Sub
+
+    <Fact>
+    Public Sub TimerTicksWithoutKeysKeepTheChosenEventAndEventsWithoutLanesDoNotStopTheWindow()
+        ResetDatabase()
+        Sql("DELETE FROM 記録 WHERE 大会番号 = 1 AND 競技番号 = 14")
+        OnUiThread(Sub()
+                       Dim main = OpenMainForm(1)
+                       ClickCell(main.DGV, 2, 3)
+                       PressKey(main.DGVDetail, Keys.Down)
+                       Tick(main.RelayRefleshTimer)
+                       Tick(main.RelayRefleshTimer)
+                       PressKey(main, Keys.Right)
+                       Assert.Equal(3, main.DGV.SelectedRows(0).Index)
+                       Assert.Equal(1, main.DGVDetail.SelectedRows(0).Index)
+                       ' No.13 has no lanes: the timer, the key after it and Enter leave it shown.
+                       PressKey(main, Keys.Left)
+                       Assert.Equal(0, main.DGVDetail.Rows.Count)
+                       Tick(main.RelayRefleshTimer)
+                       PressKey(main, Keys.Right)
+                       PressKey(main.DGVDetail, Keys.Enter)
+                       Assert.Equal(2, main.DGV.SelectedRows(0).Index)
+                       main.Close()
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub MeetWithoutRelayEventsOpensWithAnEmptyListThatRefreshAndKeysKeep()
+        ResetDatabase()
+        Sql("DELETE FROM プログラム WHERE 大会番号 = 2")
+        OnUiThread(Sub()
+                       Dim main = OpenMainForm(2)
+                       Assert.Equal("サンプル記録会", main.lbl大会名.Text)
+                       main.BtnReFlesh.PerformClick()
+                       PressKey(main, Keys.Right)
+                       Tick(main.RelayRefleshTimer)
+                       PressKey(main.DGVDetail, Keys.Enter)
+                       Assert.Equal(0, main.DGV.Rows.Count)
+                       main.Close()
+                   End Sub)
+    End Sub
 End Class

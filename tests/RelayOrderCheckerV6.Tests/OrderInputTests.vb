@@ -71,6 +71,8 @@ Public Class OrderInputTests
     <Fact>
     Public Sub TeamWithoutSwimmersTurnsStrictCheckingOffAndClosesTheDialog()
         ResetDatabase()
+        ' A team whose 登録団体 was left blank takes the same way.
+        Sql("UPDATE リレーチーム SET 登録団体 = '' WHERE チーム番号 = 103")
         Dim messages As New List(Of String)
         OnUiThread(Sub()
                        Dim main = OpenMainForm(1)
