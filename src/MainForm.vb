@@ -2,7 +2,7 @@ Public Class MainForm
 
     Private strTitle1 As String
     Private strTitle2 As String
-    Private blnExistCalss As Boolean
+    Private blnExistClass As Boolean
     Private aryClass As New ArrayList
     ''' <summary>
     ''' This is indexed directly by クラス番号, so class numbers must lie between 0 and 65000. Index 0
@@ -84,7 +84,7 @@ Public Class MainForm
     Private Const TimerReflesh As Integer = 59000
     Private SelectedRowIndexTemp As Integer = 0
     Private SelectedRowIndexDetailTemp As Integer = 0
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub MainForm_Load(sender As Object, e As EventArgs) Handles Me.Load
         ' KeyPreview sends arrow keys to MainForm_KeyDown even while a grid has focus.
         Me.KeyPreview = True
         blnView = False
@@ -155,16 +155,16 @@ Public Class MainForm
         da.Fill(dt)
 
         If dt.Rows.Count = 0 Then
-            blnExistCalss = False
+            blnExistClass = False
         Else
-            blnExistCalss = True
+            blnExistClass = True
         End If
 
         aryClass.Clear()
         aryClass.Add(0)
         ClassName(0) = ""
 
-        If blnExistCalss Then
+        If blnExistClass Then
             cmd.CommandText = "SELECT * FROM クラス  WHERE 大会番号 = " & My.Settings.TaikaiNo
             Dreader = cmd.ExecuteReader()
             While Dreader.Read()
@@ -461,7 +461,7 @@ Public Class MainForm
 
     Private Sub InputDetail(rowindex As Integer)
 
-        Dim strUID As Integer = CInt(DGV.Rows(rowindex).Cells("UID").Value)
+        Dim intUID As Integer = CInt(DGV.Rows(rowindex).Cells("UID").Value)
         Call TimerReset()
         Call SetConnectionString(My.Settings.V6Servername)
         cn.Open()
@@ -512,7 +512,7 @@ Public Class MainForm
                         LEFT JOIN 選手 AS 選手_2 ON 記録.第２泳者 = 選手_2.選手番号 AND 記録.大会番号 = 選手_2.大会番号)
                         LEFT JOIN 選手 AS 選手_3 ON 記録.第３泳者 = 選手_3.選手番号 AND 記録.大会番号 = 選手_3.大会番号)
                         LEFT JOIN 選手 AS 選手_4 ON 記録.第４泳者 = 選手_4.選手番号 AND 記録.大会番号 = 選手_4.大会番号
-                        WHERE 記録.競技番号={0} AND 記録.大会番号 = {1} ORDER BY 組,水路", strUID, My.Settings.TaikaiNo)
+                        WHERE 記録.競技番号={0} AND 記録.大会番号 = {1} ORDER BY 組,水路", intUID, My.Settings.TaikaiNo)
             DreaderTeam = cmd.ExecuteReader
 
             While DreaderTeam.Read
@@ -596,22 +596,20 @@ Public Class MainForm
     End Sub
     ''' <summary>
     ''' With the zero course in use and a 10-lane event, the shown lane is one below the stored 水路:
-    ''' stored 1 shows 0 and stored 10 shows 9. Any other lane count returns 水路 unchanged. The Lane
-    ''' parameter receives the event's lane count, not a lane.
+    ''' stored 1 shows 0 and stored 10 shows 9. Any other lane count returns 水路 unchanged.
     ''' </summary>
-    Private Function HoseiZero(Suiro As Integer, Lane As Integer) As String
+    Private Function HoseiZero(Suiro As Integer, LaneCount As Integer) As String
         Dim returnStr As String = CStr(Suiro)
-        If Lane = 10 And blnZero Then
+        If LaneCount = 10 And blnZero Then
             returnStr = CStr(CDbl(returnStr) - 1)
         End If
         Return returnStr
     End Function
 
     ''' <summary>
-    ''' This handler is wired to MouseUp despite its name. Only a left click on a cell reloads;
-    ''' clicks on headers or empty space are ignored.
+    ''' Only a left click on a cell reloads; clicks on headers or empty space are ignored.
     ''' </summary>
-    Private Sub DGV_MouseDown(sender As Object, e As MouseEventArgs) Handles DGV.MouseUp
+    Private Sub DGV_MouseUp(sender As Object, e As MouseEventArgs) Handles DGV.MouseUp
         Dim hit As System.Windows.Forms.DataGridView.HitTestInfo = DGV.HitTest(e.X, e.Y)
         Dim SelectedRowIndex As Integer
         Dim FirstIndex As Integer
@@ -643,7 +641,7 @@ Public Class MainForm
         End If
     End Sub
 
-    Private Sub SetMember(ds As Integer)
+    Private Sub SetMember(rowindex As Integer)
         Call TimerReset()
 
         DGVMember.Rows.Clear()
@@ -660,19 +658,19 @@ Public Class MainForm
 
         ' Swimmers are listed only when all four are named (TCheck 3). Incomplete, withdrawn or
         ' empty lanes show an empty list.
-        If DGVDetail.Rows(ds).Cells("TCheck").Value = 3 Then
+        If DGVDetail.Rows(rowindex).Cells("TCheck").Value = 3 Then
             Dim rIndex As Integer = DGVMember.Rows.Add
             DGVMember.Rows(rIndex).Cells("Order").Value = "第１泳者"
-            DGVMember.Rows(rIndex).Cells("Name").Value = DGVDetail.Rows(ds).Cells("1st").Value
+            DGVMember.Rows(rIndex).Cells("Name").Value = DGVDetail.Rows(rowindex).Cells("1st").Value
             rIndex = DGVMember.Rows.Add
             DGVMember.Rows(rIndex).Cells("Order").Value = "第２泳者"
-            DGVMember.Rows(rIndex).Cells("Name").Value = DGVDetail.Rows(ds).Cells("2nd").Value
+            DGVMember.Rows(rIndex).Cells("Name").Value = DGVDetail.Rows(rowindex).Cells("2nd").Value
             rIndex = DGVMember.Rows.Add
             DGVMember.Rows(rIndex).Cells("Order").Value = "第３泳者"
-            DGVMember.Rows(rIndex).Cells("Name").Value = DGVDetail.Rows(ds).Cells("3rd").Value
+            DGVMember.Rows(rIndex).Cells("Name").Value = DGVDetail.Rows(rowindex).Cells("3rd").Value
             rIndex = DGVMember.Rows.Add
             DGVMember.Rows(rIndex).Cells("Order").Value = "第４泳者"
-            DGVMember.Rows(rIndex).Cells("Name").Value = DGVDetail.Rows(ds).Cells("4th").Value
+            DGVMember.Rows(rIndex).Cells("Name").Value = DGVDetail.Rows(rowindex).Cells("4th").Value
         End If
         ' Clearing CurrentCell leaves no highlighted row in the swimmer list.
         DGVMember.CurrentCell = Nothing
@@ -693,7 +691,7 @@ Public Class MainForm
             Exit Sub
         End If
         Dim SelectedRowIndex As Integer = DGV.SelectedRows(0).Index
-        Dim strUID As Integer = CInt(DGV.Rows(SelectedRowIndex).Cells("UID").Value)
+        Dim intUID As Integer = CInt(DGV.Rows(SelectedRowIndex).Cells("UID").Value)
         Dim strKyoginame As String = DGV.Rows(SelectedRowIndex).Cells("Disp").Value
         If MessageBox.Show("消去したオーダーは再入力が必要です。",
                            "確認",
@@ -713,7 +711,7 @@ Public Class MainForm
         Call SetConnectionString(My.Settings.V6Servername)
         cn.Open()
 
-        cmd.CommandText = String.Format("UPDATE 記録マスター SET 記録マスター.第１泳者 = 0, 記録マスター.第２泳者 = 0, 記録マスター.第３泳者 = 0, 記録マスター.第４泳者 = 0 WHERE (((記録マスター.UID)={0}));", strUID)
+        cmd.CommandText = String.Format("UPDATE 記録マスター SET 記録マスター.第１泳者 = 0, 記録マスター.第２泳者 = 0, 記録マスター.第３泳者 = 0, 記録マスター.第４泳者 = 0 WHERE (((記録マスター.UID)={0}));", intUID)
         cmd.ExecuteNonQuery()
         cn.Close()
 
