@@ -339,7 +339,6 @@ Public Class MainForm
 
                         If .Item("時間").ToString <> "" Then
                             DispT = DispT & "  " & .Item("時間").ToString
-                            Dim RaceTime As String = .Item("時間")
                             Dim ConvertedTime As Date
                             ' If 日付 and 時間 cannot be parsed together, 日付 alone is used, which
                             ' means midnight of that day. A past midnight gives a negative
@@ -530,7 +529,7 @@ Public Class MainForm
                         Case 54
                             DGVDetail.Rows(rIndex).Cells("Lane").Value = "第４補欠"
                         Case Else
-                            DGVDetail.Rows(rIndex).Cells("Lane").Value = .Item("組") & "-" & HoseiZero(Int(.Item("水路")), CInt(DGV.Rows(rowindex).Cells("Suiro").Value)).ToString
+                            DGVDetail.Rows(rIndex).Cells("Lane").Value = .Item("組") & "-" & HoseiZero(Int(.Item("水路")), CInt(DGV.Rows(rowindex).Cells("Suiro").Value))
                     End Select
                     DGVDetail.Rows(rIndex).Cells("Team").Value = .Item("チーム名").ToString.Trim
                     DGVDetail.Rows(rIndex).Cells("Kiken").Value = .Item("棄権印刷マーク").ToString().Trim & If(.Item("オープン") = 1, "OP", "")
@@ -601,7 +600,7 @@ Public Class MainForm
     Private Function HoseiZero(Suiro As Integer, LaneCount As Integer) As String
         Dim returnStr As String = CStr(Suiro)
         If LaneCount = 10 And blnZero Then
-            returnStr = CStr(CDbl(returnStr) - 1)
+            returnStr = CStr(Suiro - 1)
         End If
         Return returnStr
     End Function
@@ -758,7 +757,7 @@ Public Class MainForm
                                 set 事由入力ステータス = 0,棄権印刷マーク = '',棄権電光マーク = '',事由表示 = 0
                                 where 大会番号 = {0} and 競技番号 = {1} and 組 = {2} and 水路 = {3}", My.Settings.TaikaiNo, KyogiNoTEMP, KumiTEMP, SuiroTEMP)
                 cn.Open()
-                Dim ResultCount As Integer = cmd.ExecuteNonQuery
+                cmd.ExecuteNonQuery()
                 cn.Close()
             End If
         Else
@@ -772,7 +771,7 @@ Public Class MainForm
                                 set 事由入力ステータス = 1,棄権印刷マーク = '棄権',棄権電光マーク = 'DNS',事由表示 = case when オープン = 0 then 7 else 13 end
                                 where 大会番号 = {0} and 競技番号 = {1} and 組 = {2} and 水路 = {3}", My.Settings.TaikaiNo, KyogiNoTEMP, KumiTEMP, SuiroTEMP)
                 cn.Open()
-                Dim ResultCount As Integer = cmd.ExecuteNonQuery
+                cmd.ExecuteNonQuery()
                 cn.Close()
             End If
         End If
