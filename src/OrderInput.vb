@@ -3,7 +3,7 @@ Imports System.Data.SqlClient
 
 Public Class OrderInput
     Dim _target As MainForm.UKS
-    Dim tblDetael As DataTable = New DataTable()
+    Dim tblDetail As DataTable = New DataTable()
     Dim tblTeam As DataTable = New DataTable()
     Dim da As SqlDataAdapter = New SqlDataAdapter()
     Dim daT As SqlDataAdapter = New SqlDataAdapter()
@@ -27,11 +27,11 @@ Public Class OrderInput
     ''' not the saved row. The first row returned by the Load query is the one written.
     ''' </summary>
     Private Sub BtnSave_Click(sender As Object, e As EventArgs) Handles BtnSave.Click
-        tblDetael.Rows(0).Item("第１泳者") = Code1.Text
-        tblDetael.Rows(0).Item("第２泳者") = Code2.Text
-        tblDetael.Rows(0).Item("第３泳者") = Code3.Text
-        tblDetael.Rows(0).Item("第４泳者") = Code4.Text
-        da.Update(tblDetael)
+        tblDetail.Rows(0).Item("第１泳者") = Code1.Text
+        tblDetail.Rows(0).Item("第２泳者") = Code2.Text
+        tblDetail.Rows(0).Item("第３泳者") = Code3.Text
+        tblDetail.Rows(0).Item("第４泳者") = Code4.Text
+        da.Update(tblDetail)
 
         Dim stgakushu As String = CheckGaku()
 
@@ -136,30 +136,30 @@ Public Class OrderInput
         da.SelectCommand.Parameters.AddWithValue("@SUIRO", _target.SUIRO)
         da.SelectCommand.Parameters.AddWithValue("@TaikaiNo", My.Settings.TaikaiNo)
         bu = New SqlCommandBuilder(da)
-        da.Fill(tblDetael)
+        da.Fill(tblDetail)
         ' In this row 選手番号 holds the team number, which the save step matches against
         ' リレーチーム.チーム番号.
-        TeamCode = tblDetael.Rows(0).Item("選手番号")
+        TeamCode = tblDetail.Rows(0).Item("選手番号")
         ' A null slot is shown as "0", which the rest of the form treats as no swimmer entered.
-        If IsDBNull(tblDetael.Rows(0).Item("第１泳者")) Then
+        If IsDBNull(tblDetail.Rows(0).Item("第１泳者")) Then
             Code1.Text = "0"
         Else
-            Code1.Text = tblDetael.Rows(0).Item("第１泳者")
+            Code1.Text = tblDetail.Rows(0).Item("第１泳者")
         End If
-        If IsDBNull(tblDetael.Rows(0).Item("第２泳者")) Then
+        If IsDBNull(tblDetail.Rows(0).Item("第２泳者")) Then
             Code2.Text = "0"
         Else
-            Code2.Text = tblDetael.Rows(0).Item("第２泳者")
+            Code2.Text = tblDetail.Rows(0).Item("第２泳者")
         End If
-        If IsDBNull(tblDetael.Rows(0).Item("第３泳者")) Then
+        If IsDBNull(tblDetail.Rows(0).Item("第３泳者")) Then
             Code3.Text = "0"
         Else
-            Code3.Text = tblDetael.Rows(0).Item("第３泳者")
+            Code3.Text = tblDetail.Rows(0).Item("第３泳者")
         End If
-        If IsDBNull(tblDetael.Rows(0).Item("第４泳者")) Then
+        If IsDBNull(tblDetail.Rows(0).Item("第４泳者")) Then
             Code4.Text = "0"
         Else
-            Code4.Text = tblDetael.Rows(0).Item("第４泳者")
+            Code4.Text = tblDetail.Rows(0).Item("第４泳者")
         End If
         GetName(Code1.Text, 1)
         GetName(Code2.Text, 2)
@@ -183,7 +183,7 @@ Public Class OrderInput
             End If
             ' Builds the pick list text, e.g. number 123 and name 山田太郎 give "  123    山田太郎 所属".
             ' The combo uses a fixed-pitch font, so the padding keeps the columns lined up.
-            tmptbl.Columns.Add("Disp", Type.GetType("System.String"))
+            tmptbl.Columns.Add("Disp", GetType(String))
             For i As Integer = 0 To tmptbl.Rows.Count - 1
                 tmptbl.Rows(i).Item("Disp") =
                     tmptbl.Rows(i).Item("選手番号").ToString.PadLeft(5) + " " +
@@ -208,13 +208,13 @@ Public Class OrderInput
     ''' Returns True only when the code matches exactly one swimmer, and then shows the name and
     ''' kana. On failure the box turns red and is reset to 0, with the reason in the name label.
     ''' </summary>
-    Private Function GetName(ByVal code As String, ByVal oredr As Integer) As Boolean
-        Dim lblname As Label = New Label()
+    Private Function GetName(ByVal code As String, ByVal order As Integer) As Boolean
+        Dim lblname As Label
         Dim bln As Boolean = True
-        Dim tbx As TextBox = New TextBox()
+        Dim tbx As TextBox
         Dim lblKana As Label
 
-        Select Case oredr
+        Select Case order
             Case 1
                 lblname = Name1
                 tbx = Code1
@@ -251,10 +251,10 @@ Public Class OrderInput
         Else
             ' A slot of 0 skips the duplicate test, so several empty slots are allowed.
             If tbx.Text <> 0 Then
-                Dim dblD As Boolean = False
+                Dim blnDuplicate As Boolean = False
                 Dim _tbx As TextBox = New TextBox()
                 For i As Integer = 1 To 4
-                    If i <> oredr Then
+                    If i <> order Then
                         Select Case i
                             Case 1
                                 _tbx = Code1
@@ -265,10 +265,10 @@ Public Class OrderInput
                             Case 4
                                 _tbx = Code4
                         End Select
-                        If tbx.Text = _tbx.Text Then dblD = True
+                        If tbx.Text = _tbx.Text Then blnDuplicate = True
                     End If
                 Next
-                If dblD = True Then
+                If blnDuplicate = True Then
                     lblKana.Text = ""
                     lblname.Text = "既に登録されてます。"
                     tbx.BackColor = Color.Red
@@ -415,7 +415,7 @@ Public Class OrderInput
         If tbx.Text <> "0" Then
             ' The slot number comes from the control name: "Code3".Substring(4, 1) gives 3.
             ' Renaming the boxes breaks this. Cancel keeps focus on a box that failed.
-            If Not GetName(tbx.Text, Int(tbx.Name.ToString.Substring(4, 1))) Then
+            If Not GetName(tbx.Text, Int(tbx.Name.Substring(4, 1))) Then
                 e.Cancel = True
                 tbx.Select()
             End If
@@ -427,8 +427,8 @@ Public Class OrderInput
         Dim tbx As TextBox = CType(sender, TextBox)
         tbx.BackColor = Color.White
         ' Clears the placeholder 0 so typing replaces it instead of appending to it.
-        If sender.text = "0" Then
-            sender.text = ""
+        If tbx.Text = "0" Then
+            tbx.Text = ""
         End If
         lblIchiran.Visible = True
     End Sub
@@ -438,7 +438,7 @@ Public Class OrderInput
             ' SelectedValue is 選手番号, set by ValueMember. If the lookup fails, the list stays open
             ' for another choice.
             tbx.Text = CmbName.SelectedValue
-            If Not GetName(tbx.Text, Int(tbx.Name.ToString().Substring(4, 1))) Then
+            If Not GetName(tbx.Text, Int(tbx.Name.Substring(4, 1))) Then
                 Exit Sub
             End If
             CmbName.Visible = False
