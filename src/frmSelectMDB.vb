@@ -2,10 +2,10 @@ Imports System.IO
 Imports System.Data.OleDb
 
 Public Class frmSelectMDB
-    Dim Mode As Short = False
+    Dim Mode As Short = 0
 
     Private Sub frmSelectMDB_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
-        Dim ｄｓｇ As DataGridViewColumn
+        Dim dgvColumn As DataGridViewColumn
         Me.DataGridView1.Columns.Add("No", "No")
         Me.DataGridView1.Columns.Add("大会名", "大会名")
         Me.DataGridView1.Columns.Add("Date", "期間")
@@ -13,16 +13,16 @@ Public Class frmSelectMDB
         Me.DataGridView1.Columns.Add("File", "File")
 
         ''''カラムの幅を設定
-        ｄｓｇ = Me.DataGridView1.Columns("No")
-        ｄｓｇ.Width = 30
-        ｄｓｇ = Me.DataGridView1.Columns("大会名")
-        ｄｓｇ.Width = 300
-        ｄｓｇ = Me.DataGridView1.Columns("Date")
-        ｄｓｇ.Width = 150
-        ｄｓｇ = Me.DataGridView1.Columns("File")
-        ｄｓｇ.Visible = False
+        dgvColumn = Me.DataGridView1.Columns("No")
+        dgvColumn.Width = 30
+        dgvColumn = Me.DataGridView1.Columns("大会名")
+        dgvColumn.Width = 300
+        dgvColumn = Me.DataGridView1.Columns("Date")
+        dgvColumn.Width = 150
+        dgvColumn = Me.DataGridView1.Columns("File")
+        dgvColumn.Visible = False
 
-        lblSelectedDirectory.Text = My.Settings.ResultFile.ToString
+        lblSelectedDirectory.Text = My.Settings.ResultFile
 
         ChangeData()
 
