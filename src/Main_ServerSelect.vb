@@ -40,7 +40,7 @@ Public Class Main_ServerSelect
 
     Private Sub ServerSelect_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         '以前の通信結果の値が残っていれば表示する
-        If My.Settings.V6Servername.ToString.Length > 0 Then
+        If My.Settings.V6Servername.Length > 0 Then
             TbxServerName.Text = My.Settings.V6Servername
             ' The saved name already has the suffix, so it is not appended twice.
             CheckServerConnection_Click(sender, e)
